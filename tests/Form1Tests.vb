@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Drives the real Form1 under Mono's registry emulation, one test at a time (one display, one
-''' registry). Form1_Closed ends the process, so a mainForm is disposed, never closed.
+''' registry). Form1_Closed ends the process, so a form is disposed, never closed.
 ''' </summary>
 Public Class Form1Tests
     Implements IDisposable
