@@ -77,7 +77,7 @@ Public Class Form1
         Dim keyName As String, key As RegistryKey, WorkDomain As String
 
         Try
-            keyName = "Software\\Microsoft\\Windows NT\\CurrentVersion\\Winlogon"
+            keyName = "Software\Microsoft\Windows NT\CurrentVersion\Winlogon"
             key = Registry.LocalMachine.OpenSubKey(keyName, False)
 
             ' Check if key exists, if not, don't proceed.
@@ -143,7 +143,7 @@ Public Class Form1
         Dim keyName As String, key As RegistryKey
 
         Try
-            keyName = "Software\\Microsoft\\Windows NT\\CurrentVersion\\Winlogon"
+            keyName = "Software\Microsoft\Windows NT\CurrentVersion\Winlogon"
             ' Opening the key for writing raises an exception without sufficient rights, which
             ' lands in the Catch below.
             key = Registry.LocalMachine.OpenSubKey(keyName, True)
